@@ -13,40 +13,28 @@ Public NotInheritable Class Лист1
     ''' the field name, picks the workbook name, so renaming a field alone changes nothing in the
     ''' sheet.
     ''' </summary>
-    <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
     Friend WithEvents price_cat As Global.Microsoft.Office.Tools.Excel.NamedRange
 
-    <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
     Friend WithEvents price_code As Global.Microsoft.Office.Tools.Excel.NamedRange
 
-    <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
     Friend WithEvents price_date As Global.Microsoft.Office.Tools.Excel.NamedRange
 
-    <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
     Friend WithEvents price_good As Global.Microsoft.Office.Tools.Excel.NamedRange
 
-    <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
     Friend WithEvents price_name As Global.Microsoft.Office.Tools.Excel.NamedRange
 
-    <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
     Friend WithEvents price_price As Global.Microsoft.Office.Tools.Excel.NamedRange
 
-    <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
     Friend WithEvents price_subcat As Global.Microsoft.Office.Tools.Excel.NamedRange
 
-    <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
     Friend WithEvents price_vendor As Global.Microsoft.Office.Tools.Excel.NamedRange
 
-    <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
     Friend WithEvents shop_mail As Global.Microsoft.Office.Tools.Excel.NamedRange
 
-    <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
     Friend WithEvents shop_name As Global.Microsoft.Office.Tools.Excel.NamedRange
 
-    <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
     Friend WithEvents shop_phone As Global.Microsoft.Office.Tools.Excel.NamedRange
 
-    <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
     Friend WithEvents shop_rate As Global.Microsoft.Office.Tools.Excel.NamedRange
 
     ''' <summary>
