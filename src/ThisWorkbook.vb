@@ -172,14 +172,16 @@ Public NotInheritable Class ThisWorkbook
             firm_n = old_firm_n
             URL = old_URL
 
-            ' The count is never reset, so the import stops at the 1001st row with neither a
-            ' name nor a cost, counted over the whole sheet rather than in a run.
+            ' The count starts again on a row with a name or a cost, so the import stops only
+            ' after a run of more than 1000 rows with neither, the end of the list.
             If (name = "" And price = "") Then
                 price_flag = price_flag + 1
                 If price_flag > 1000 Then
                     Exit For
 
                 End If
+            Else
+                price_flag = 0
             End If
 
 

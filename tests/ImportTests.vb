@@ -45,11 +45,15 @@ Public Class ImportTests
             Dim start As New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}"" ""{2}""", Path.Combine(here, "ExcelHost.exe"), book, Path.Combine(here, "MegaShop.dll"))) With {.UseShellExecute = False}
             start.EnvironmentVariables("LANG") = "ru_RU.UTF-8"
             Using host As Process = Process.Start(start)
-                ' The user answers "Успешное завершение импорта" with Enter once it shows.
+                ' The progress window stays up through the import; the user answers
+                ' "Успешное завершение импорта" with Enter once it shows.
+                Dim progressShown As Boolean = False
                 Do Until host.WaitForExit(500)
-                    Process.Start("xdotool", "search --name ^MegaShop$ key --window %1 Return").WaitForExit()
+                    progressShown = progressShown OrElse Xdotool("search --name ^ getwindowname %@").Contains("Выполняется импорт")
+                    Xdotool("search --name ^MegaShop$ key --window %1 Return")
                 Loop
                 Assert.Equal(0, host.ExitCode)
+                Assert.True(progressShown)
             End Using
 
             Dim rows As New List(Of String())
@@ -72,5 +76,40 @@ Public Class ImportTests
         Assert.Equal(2, rows.Count)
         Assert.Equal({"A1", "Firm A1", "Hammer", "http://shop.example/hammer", "12.5", "2026-12-01 00:00:00", "A", " ", " ", " ", " ", " "}, rows(0))
         Assert.Equal({"A2", "Firm A2", "Saw", "", "7", "2026-12-01 00:00:00", "A", " ", " ", " ", " ", " "}, rows(1))
+    End Sub
+
+    Private Shared Function Xdotool(ByVal arguments As String) As String
+        Using command As Process = Process.Start(New ProcessStartInfo("xdotool", arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Return command.StandardOutput.ReadToEnd()
+        End Using
+    End Function
+
+    <Fact()> _
+    Public Sub HeadingsFillTheSlotsOfTheirOutlineLevel()
+        Dim rows = Import(Sub(sheet)
+                              Put(sheet, 5, "A", "Tools")
+                              Put(sheet, 6, "A1", "", "", 1)
+                              Put(sheet, 7, "A1a", "Hammer", "5", 2)
+                              Put(sheet, 8, "A2", "Saws", "", 1)
+                              Put(sheet, 9, "A2a", "Saw", "7", 2)
+                              Put(sheet, 10, "A2b", "", "9", 2)
+                          End Sub)
+        ' A2b has no name, so it is skipped.
+        Assert.Equal({"A1a", "A2a"}, rows.Select(Function(row) row(0)))
+        Assert.Equal({"A", "A1", " ", " ", " ", " "}, rows(0).Skip(6))
+        Assert.Equal({"A", "A2", " ", " ", " ", " "}, rows(1).Skip(6))
+    End Sub
+
+    <Fact()> _
+    Public Sub ImportEndsOnlyAfterARunOfMoreThan1000EmptyRows()
+        ' Runs of 1000 empty rows, 2000 in all, lie between the first three products; a run of
+        ' 1001 comes before the last.
+        Dim rows = Import(Sub(sheet)
+                              Put(sheet, 5, "P1", "First", "1")
+                              Put(sheet, 1006, "P2", "Second", "2")
+                              Put(sheet, 2007, "P3", "Third", "3")
+                              Put(sheet, 3009, "P4", "Fourth", "4")
+                          End Sub)
+        Assert.Equal({"P1", "P2", "P3"}, rows.Select(Function(row) row(0)))
     End Sub
 End Class
