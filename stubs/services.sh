@@ -20,6 +20,6 @@ pgrep -x krb5kdc > /dev/null || krb5kdc
 listening 8888
 kinit -k -t $run/keytab "$user"
 grep -q " dbserver.example$" /etc/hosts || echo "127.0.0.1 dbserver.example" >> /etc/hosts
-pkill -f SqlServer.exe
-mono "$stubs/SqlServer/bin/Debug/net48/SqlServer.exe" "$MEGASHOP_DB" "$stubs/../src/MegaShop.sql" > $run/sqlserver.log 2>&1 &
+pgrep -f SqlServer.exe > /dev/null ||
+    mono "$stubs/SqlServer/bin/Debug/net48/SqlServer.exe" "$MEGASHOP_DB" "$stubs/../src/MegaShop.sql" > $run/sqlserver.log 2>&1 &
 listening 1433
