@@ -71,11 +71,11 @@ Namespace Microsoft.Office.Tools
     Public Class HostItem
         Implements ISupportInitialize
 
-        Protected ReadOnly HostItemProvider As Microsoft.VisualStudio.Tools.Applications.Runtime.IHostItemProvider
+        Protected ReadOnly HostItemProvider As IHostItemProvider
 
         Public Event Startup As EventHandler
 
-        Public Sub New(ByVal hostItemProvider As Microsoft.VisualStudio.Tools.Applications.Runtime.IHostItemProvider, ByVal runtimeCallback As Microsoft.VisualStudio.Tools.Applications.Runtime.IRuntimeServiceProvider, ByVal primaryCookie As String, ByVal container As Object, ByVal identifier As String)
+        Public Sub New(ByVal hostItemProvider As IHostItemProvider, ByVal runtimeCallback As IRuntimeServiceProvider, ByVal primaryCookie As String, ByVal container As Object, ByVal identifier As String)
             Me.HostItemProvider = hostItemProvider
         End Sub
 
@@ -96,7 +96,7 @@ Namespace Microsoft.Office.Tools
     Public Class ActionsPane
         Inherits HostItem
 
-        Public Sub New(ByVal hostItemProvider As Microsoft.VisualStudio.Tools.Applications.Runtime.IHostItemProvider, ByVal runtimeCallback As Microsoft.VisualStudio.Tools.Applications.Runtime.IRuntimeServiceProvider, ByVal primaryCookie As String, ByVal container As Object, ByVal identifier As String)
+        Public Sub New(ByVal hostItemProvider As IHostItemProvider, ByVal runtimeCallback As IRuntimeServiceProvider, ByVal primaryCookie As String, ByVal container As Object, ByVal identifier As String)
             MyBase.New(hostItemProvider, runtimeCallback, primaryCookie, container, identifier)
         End Sub
     End Class
@@ -107,7 +107,7 @@ Namespace Microsoft.Office.Tools.Excel
     Public Class Workbook
         Inherits Microsoft.Office.Tools.HostItem
 
-        Public Sub New(ByVal hostItemProvider As Microsoft.VisualStudio.Tools.Applications.Runtime.IHostItemProvider, ByVal runtimeCallback As Microsoft.VisualStudio.Tools.Applications.Runtime.IRuntimeServiceProvider, ByVal primaryCookie As String, ByVal container As Object, ByVal identifier As String)
+        Public Sub New(ByVal hostItemProvider As IHostItemProvider, ByVal runtimeCallback As IRuntimeServiceProvider, ByVal primaryCookie As String, ByVal container As Object, ByVal identifier As String)
             MyBase.New(hostItemProvider, runtimeCallback, primaryCookie, container, identifier)
         End Sub
 
@@ -126,7 +126,7 @@ Namespace Microsoft.Office.Tools.Excel
     Public Class Worksheet
         Inherits Microsoft.Office.Tools.HostItem
 
-        Public Sub New(ByVal hostItemProvider As Microsoft.VisualStudio.Tools.Applications.Runtime.IHostItemProvider, ByVal runtimeCallback As Microsoft.VisualStudio.Tools.Applications.Runtime.IRuntimeServiceProvider, ByVal primaryCookie As String, ByVal container As Object, ByVal identifier As String)
+        Public Sub New(ByVal hostItemProvider As IHostItemProvider, ByVal runtimeCallback As IRuntimeServiceProvider, ByVal primaryCookie As String, ByVal container As Object, ByVal identifier As String)
             MyBase.New(hostItemProvider, runtimeCallback, primaryCookie, container, identifier)
         End Sub
     End Class
@@ -134,7 +134,7 @@ Namespace Microsoft.Office.Tools.Excel
     Public Class NamedRange
         Inherits Microsoft.Office.Tools.HostItem
 
-        Public Sub New(ByVal hostItemProvider As Microsoft.VisualStudio.Tools.Applications.Runtime.IHostItemProvider, ByVal runtimeCallback As Microsoft.VisualStudio.Tools.Applications.Runtime.IRuntimeServiceProvider, ByVal primaryCookie As String, ByVal container As Object, ByVal identifier As String)
+        Public Sub New(ByVal hostItemProvider As IHostItemProvider, ByVal runtimeCallback As IRuntimeServiceProvider, ByVal primaryCookie As String, ByVal container As Object, ByVal identifier As String)
             MyBase.New(hostItemProvider, runtimeCallback, primaryCookie, container, identifier)
         End Sub
     End Class
