@@ -20,6 +20,7 @@ pgrep -x krb5kdc > /dev/null || krb5kdc
 listening 8888
 kinit -k -t $run/keytab "$user"
 grep -q " dbserver.example$" /etc/hosts || echo "127.0.0.1 dbserver.example" >> /etc/hosts
-pgrep -f SqlServer.exe > /dev/null ||
-    mono "$stubs/SqlServer/bin/Debug/net48/SqlServer.exe" "$MEGASHOP_DB" "$stubs/../src/MegaShop.sql" > $run/sqlserver.log 2>&1 &
+if ! pgrep -f SqlServer.exe > /dev/null; then
+    mono "$stubs/SqlServer/bin/Debug/net48/SqlServer.exe" "$MEGASHOP_DB" "$stubs/../src/MegaShop.sql" > $run/sqlserver.log 2>&1 < /dev/null &
+fi
 listening 1433
