@@ -97,6 +97,11 @@ Public NotInheritable Class ThisWorkbook
             Else : old_URL = ""
             End If
 
+            ' Slots from the pending row's level down belong to the group before it.
+            For K As Integer = OUT To 6
+                dim_9(K) = Nothing
+            Next
+
             ' A pending row followed by a deeper row is a heading. For example, take row 5 at
             ' level 1 with code "A" and row 6 at level 2. At J=6, dim_9(1) becomes "A". At
             ' J=7, if row 7 is not deeper, row 6 is inserted with P1 = "A". The heading slot
@@ -119,9 +124,10 @@ Public NotInheritable Class ThisWorkbook
                     SqlCommand2.Parameters("@URL").Value = URL
                     SqlCommand2.Parameters("@Name").Value = name
                     ' Val reads the displayed text up to the first character that cannot be
-                    ' part of a number, with "." as the only decimal point. "12.50 руб" gives
-                    ' 12.5, "12,50" gives 12, and an empty cell gives 0.
-                    SqlCommand2.Parameters("@Cost").Value = Val(price)
+                    ' part of a number, with "." as the only decimal point, so the current
+                    ' culture's decimal separator is turned into "." first. "12.50 руб" gives
+                    ' 12.5, "12,50" under a comma culture gives 12.5, and an empty cell gives 0.
+                    SqlCommand2.Parameters("@Cost").Value = Val(Replace(price, Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator, "."))
                     ' An unset slot is sent as a single space, not as null.
                     If Not (dim_9(1) Is Nothing) Then
                         SqlCommand2.Parameters("@P1").Value = dim_9(1).ToString

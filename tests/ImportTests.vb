@@ -72,10 +72,14 @@ Public Class ImportTests
                               Put(sheet, 5, "A", "Tools")
                               Put(sheet, 6, "A1", "Hammer", "12.50 руб", 1, "http://shop.example/hammer")
                               Put(sheet, 7, "A2", "Saw", "7", 1)
+                              ' Shown with the sheet's decimal comma, as 7,25.
+                              Put(sheet, 8, "A3", "Drill", "", 1)
+                              sheet.Cell(8, 4).SetValue(7.25).Style.NumberFormat.Format = "0.00"
                           End Sub)
-        Assert.Equal(2, rows.Count)
+        Assert.Equal(3, rows.Count)
         Assert.Equal({"A1", "Firm A1", "Hammer", "http://shop.example/hammer", "12.5", "2026-12-01 00:00:00", "A", " ", " ", " ", " ", " "}, rows(0))
         Assert.Equal({"A2", "Firm A2", "Saw", "", "7", "2026-12-01 00:00:00", "A", " ", " ", " ", " ", " "}, rows(1))
+        Assert.Equal("7.25", rows(2)(4))
     End Sub
 
     Private Shared Function Xdotool(ByVal arguments As String) As String
@@ -93,11 +97,16 @@ Public Class ImportTests
                               Put(sheet, 8, "A2", "Saws", "", 1)
                               Put(sheet, 9, "A2a", "Saw", "7", 2)
                               Put(sheet, 10, "A2b", "", "9", 2)
+                              Put(sheet, 11, "A3", "Glue", "4", 1)
+                              Put(sheet, 12, "B", "Paint")
+                              Put(sheet, 13, "B1", "Brush", "3", 1)
                           End Sub)
-        ' A2b has no name, so it is skipped.
-        Assert.Equal({"A1a", "A2a"}, rows.Select(Function(row) row(0)))
+        ' A2b has no name, so it is skipped. A3 and B clear the slots their group left below them.
+        Assert.Equal({"A1a", "A2a", "A3", "B1"}, rows.Select(Function(row) row(0)))
         Assert.Equal({"A", "A1", " ", " ", " ", " "}, rows(0).Skip(6))
         Assert.Equal({"A", "A2", " ", " ", " ", " "}, rows(1).Skip(6))
+        Assert.Equal({"A", " ", " ", " ", " ", " "}, rows(2).Skip(6))
+        Assert.Equal({"B", " ", " ", " ", " ", " "}, rows(3).Skip(6))
     End Sub
 
     <Fact()> _
