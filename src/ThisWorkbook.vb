@@ -21,20 +21,20 @@ Public NotInheritable Class ThisWorkbook
         Dim J As Integer
         Dim price As String
         Dim cod As String
-        Dim ora_c As Integer
+        Dim COLUMN_CODE As Integer
         Dim name As String
         Dim date_of_price As String
         Dim firm_n As String
-        Dim OUT As Integer
-        Dim old_firm_n As String
-        Dim old_cod As String
-        Dim old_ora_c As Integer
-        Dim old_Cost As String
-        Dim old_name As String
-        Dim old_URL As String
+        Dim level As Integer
+        Dim next_firm_n As String
+        Dim next_cod As String
+        Dim next_level As Integer
+        Dim next_cost As String
+        Dim next_name As String
+        Dim next_URL As String
         Dim URL As String
-        Dim price_flag As Integer
-        Dim dim_9() As String
+        Dim empty_rows As Integer
+        Dim headings() As String
         Dim Rw, Cl, PRICE_RAW, COLUMN_FIRM, _
           COLUMN_NAME, COLUMN_COST, COL_URL As Integer
         Dim new_form As New Form1
@@ -51,7 +51,7 @@ Public NotInheritable Class ThisWorkbook
         ' its hyperlink, and 4 the cost. Products start at row 5.
         Rw = 2
         Cl = 2
-        ora_c = 1
+        COLUMN_CODE = 1
         COLUMN_NAME = 3
         COLUMN_FIRM = 2
         COL_URL = 3
@@ -61,12 +61,10 @@ Public NotInheritable Class ThisWorkbook
         date_of_price = Me.ActiveSheet.Cells(Rw, Cl).text
         ' Slots 1 to 6 hold the current heading for each outline level and feed @P1 to @P6, so
         ' heading rows must sit at levels 1 to 6, the array's bounds. Slot 0 is never sent.
-        ReDim dim_9(6)
+        ReDim headings(6)
         name = Me.ActiveSheet.Cells(PRICE_RAW, COLUMN_NAME).Text
         price = Me.ActiveSheet.Cells(PRICE_RAW, COLUMN_COST).Text
-        ' ora_c serves here only as the code column index, 1. The outline levels go in OUT and
-        ' old_ora_c.
-        cod = Me.ActiveSheet.Cells(PRICE_RAW, ora_c).Text
+        cod = Me.ActiveSheet.Cells(PRICE_RAW, COLUMN_CODE).Text
         firm_n = Me.ActiveSheet.Cells(PRICE_RAW, COLUMN_FIRM).Text
 
         If Me.ActiveSheet.cells(PRICE_RAW, COL_URL).hyperlinks.count > 0 Then
@@ -74,10 +72,10 @@ Public NotInheritable Class ThisWorkbook
         Else : URL = ""
         End If
 
-        OUT = Me.ActiveSheet.Rows(PRICE_RAW).OutlineLevel
+        level = Me.ActiveSheet.Rows(PRICE_RAW).OutlineLevel
 
-        price_flag = 0
-        ' Row J is only read ahead; the pending row (name, cod, OUT and the rest) is the one
+        empty_rows = 0
+        ' Row J is only read ahead; the pending row (name, cod, level and the rest) is the one
         ' being decided on. Rows after 20000 are never read, and the row still pending when
         ' the loop ends is never written.
         For J = PRICE_RAW + 1 To 20000 'выбираем все прайсы в порядке строки сортировки цен
@@ -85,29 +83,29 @@ Public NotInheritable Class ThisWorkbook
             new_form.TextBox1.Text = J.ToString
             new_form.Refresh()
 
-            old_name = Me.ActiveSheet.Cells(J, COLUMN_NAME).text
-            old_Cost = Me.ActiveSheet.Cells(J, COLUMN_COST).text
-            old_firm_n = Me.ActiveSheet.Cells(J, COLUMN_FIRM).text
-            old_cod = Me.ActiveSheet.Cells(J, ora_c).text
+            next_name = Me.ActiveSheet.Cells(J, COLUMN_NAME).text
+            next_cost = Me.ActiveSheet.Cells(J, COLUMN_COST).text
+            next_firm_n = Me.ActiveSheet.Cells(J, COLUMN_FIRM).text
+            next_cod = Me.ActiveSheet.Cells(J, COLUMN_CODE).text
 
-            old_ora_c = Me.ActiveSheet.Rows(J).OutlineLevel
+            next_level = Me.ActiveSheet.Rows(J).OutlineLevel
 
             If Me.ActiveSheet.Cells(J, COL_URL).Hyperlinks.Count > 0 Then
-                old_URL = Me.ActiveSheet.Cells(J, COL_URL).Hyperlinks(1).name
-            Else : old_URL = ""
+                next_URL = Me.ActiveSheet.Cells(J, COL_URL).Hyperlinks(1).name
+            Else : next_URL = ""
             End If
 
             ' Slots from the pending row's level down belong to the group before it.
-            For K As Integer = OUT To 6
-                dim_9(K) = Nothing
+            For K As Integer = level To 6
+                headings(K) = Nothing
             Next
 
             ' A pending row followed by a deeper row is a heading. For example, take row 5 at
-            ' level 1 with code "A" and row 6 at level 2. At J=6, dim_9(1) becomes "A". At
+            ' level 1 with code "A" and row 6 at level 2. At J=6, headings(1) becomes "A". At
             ' J=7, if row 7 is not deeper, row 6 is inserted with P1 = "A". The heading slot
             ' keeps the code cell, not the name.
-            If old_ora_c - OUT > 0 Then
-                dim_9(OUT) = cod
+            If next_level - level > 0 Then
+                headings(level) = cod
             Else
 
 
@@ -129,33 +127,33 @@ Public NotInheritable Class ThisWorkbook
                     ' 12.5, "12,50" under a comma culture gives 12.5, and an empty cell gives 0.
                     SqlCommand2.Parameters("@Cost").Value = Val(Replace(price, Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator, "."))
                     ' An unset slot is sent as a single space, not as null.
-                    If Not (dim_9(1) Is Nothing) Then
-                        SqlCommand2.Parameters("@P1").Value = dim_9(1).ToString
+                    If Not (headings(1) Is Nothing) Then
+                        SqlCommand2.Parameters("@P1").Value = headings(1).ToString
                     Else
                         SqlCommand2.Parameters("@P1").Value = " "
                     End If
-                    If Not (dim_9(2) Is Nothing) Then
-                        SqlCommand2.Parameters("@P2").Value = dim_9(2).ToString
+                    If Not (headings(2) Is Nothing) Then
+                        SqlCommand2.Parameters("@P2").Value = headings(2).ToString
                     Else
                         SqlCommand2.Parameters("@P2").Value = " "
                     End If
-                    If Not (dim_9(3) Is Nothing) Then
-                        SqlCommand2.Parameters("@P3").Value = dim_9(3).ToString
+                    If Not (headings(3) Is Nothing) Then
+                        SqlCommand2.Parameters("@P3").Value = headings(3).ToString
                     Else
                         SqlCommand2.Parameters("@P3").Value = " "
                     End If
-                    If Not (dim_9(4) Is Nothing) Then
-                        SqlCommand2.Parameters("@P4").Value = dim_9(4).ToString
+                    If Not (headings(4) Is Nothing) Then
+                        SqlCommand2.Parameters("@P4").Value = headings(4).ToString
                     Else
                         SqlCommand2.Parameters("@P4").Value = " "
                     End If
-                    If Not (dim_9(5) Is Nothing) Then
-                        SqlCommand2.Parameters("@P5").Value = dim_9(5).ToString
+                    If Not (headings(5) Is Nothing) Then
+                        SqlCommand2.Parameters("@P5").Value = headings(5).ToString
                     Else
                         SqlCommand2.Parameters("@P5").Value = " "
                     End If
-                    If Not (dim_9(6) Is Nothing) Then
-                        SqlCommand2.Parameters("@P6").Value = dim_9(6).ToString
+                    If Not (headings(6) Is Nothing) Then
+                        SqlCommand2.Parameters("@P6").Value = headings(6).ToString
                     Else
                         SqlCommand2.Parameters("@P6").Value = " "
                     End If
@@ -170,24 +168,24 @@ Public NotInheritable Class ThisWorkbook
 
             ' The row just read becomes the pending row. These assignments must come after the
             ' decision above, which still needs the previous row's values.
-            name = old_name
+            name = next_name
 
-            price = old_Cost
-            cod = old_cod
-            OUT = old_ora_c
-            firm_n = old_firm_n
-            URL = old_URL
+            price = next_cost
+            cod = next_cod
+            level = next_level
+            firm_n = next_firm_n
+            URL = next_URL
 
             ' The count starts again on a row with a name or a cost, so the import stops only
             ' after a run of more than 1000 rows with neither, the end of the list.
             If (name = "" And price = "") Then
-                price_flag = price_flag + 1
-                If price_flag > 1000 Then
+                empty_rows = empty_rows + 1
+                If empty_rows > 1000 Then
                     Exit For
 
                 End If
             Else
-                price_flag = 0
+                empty_rows = 0
             End If
 
 
