@@ -128,32 +128,32 @@ Public NotInheritable Class ThisWorkbook
                     SqlCommand2.Parameters("@Cost").Value = Val(Replace(price, Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator, "."))
                     ' An unset slot is sent as a single space, not as null.
                     If Not (headings(1) Is Nothing) Then
-                        SqlCommand2.Parameters("@P1").Value = headings(1).ToString
+                        SqlCommand2.Parameters("@P1").Value = headings(1)
                     Else
                         SqlCommand2.Parameters("@P1").Value = " "
                     End If
                     If Not (headings(2) Is Nothing) Then
-                        SqlCommand2.Parameters("@P2").Value = headings(2).ToString
+                        SqlCommand2.Parameters("@P2").Value = headings(2)
                     Else
                         SqlCommand2.Parameters("@P2").Value = " "
                     End If
                     If Not (headings(3) Is Nothing) Then
-                        SqlCommand2.Parameters("@P3").Value = headings(3).ToString
+                        SqlCommand2.Parameters("@P3").Value = headings(3)
                     Else
                         SqlCommand2.Parameters("@P3").Value = " "
                     End If
                     If Not (headings(4) Is Nothing) Then
-                        SqlCommand2.Parameters("@P4").Value = headings(4).ToString
+                        SqlCommand2.Parameters("@P4").Value = headings(4)
                     Else
                         SqlCommand2.Parameters("@P4").Value = " "
                     End If
                     If Not (headings(5) Is Nothing) Then
-                        SqlCommand2.Parameters("@P5").Value = headings(5).ToString
+                        SqlCommand2.Parameters("@P5").Value = headings(5)
                     Else
                         SqlCommand2.Parameters("@P5").Value = " "
                     End If
                     If Not (headings(6) Is Nothing) Then
-                        SqlCommand2.Parameters("@P6").Value = headings(6).ToString
+                        SqlCommand2.Parameters("@P6").Value = headings(6)
                     Else
                         SqlCommand2.Parameters("@P6").Value = " "
                     End If
